@@ -334,7 +334,7 @@ Partial Public Class Form1
                 ' This is the angle between the line and the point's direction from the start. Its
                 ' cosine part is the distance along the line, and its sine part is the offset,
                 ' with negative shown as left.
-                cha = fwjg - jsfwj
+                cha = jsfwj - fwjg
                 y_jl = bc * Math.Sin(cha)
                 x_jl = bc * Math.Cos(cha)
                 y_jl = Int(y_jl * 1000) / 1000

@@ -226,7 +226,7 @@ zhongjian:
         End If
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         If dk = True Then
             xxkaishi = Val(TextBox28.Text)
             xxjieshu = Val(TextBox29.Text)

@@ -48,12 +48,10 @@ Partial Public Class Form1
         zx2 = jsx
         zy2 = jsy
 
-        If ComboBox5.Text = "中心桩" Then
-            ' Rounds to 1/jingdu. Example: jingdu = 1000 turns 123.4567 into 123.457. Int floors,
-            ' so halves round toward +infinity.
-            x = Int(jsx * jingdu + 0.5) / jingdu
-            y = Int(jsy * jingdu + 0.5) / jingdu
-        End If
+        ' The centre goes into every row, 中心桩 or 中边桩. Rounds to 1/jingdu. Example: jingdu =
+        ' 1000 turns 123.4567 into 123.457. Int floors, so halves round toward +infinity.
+        x = Int(jsx * jingdu + 0.5) / jingdu
+        y = Int(jsy * jingdu + 0.5) / jingdu
 
         If bzjuli > 0 Then
             If ComboBox5.Text = "中边桩" Then
@@ -389,6 +387,27 @@ Partial Public Class Form1
         y = z + l * Math.Sin(jffw * Math.PI / 180)
         l = jffw + c
         If fsdk = False Then zbxss()
+    End Sub
+
+    ''' <summary>
+    ''' The batch counterpart of zbxs: side stakes at bzjuli along bearing l from the centre x, y,
+    ''' all rounded to 1/jingdu, with no screen field written; then the elevation at chainage k.
+    ''' </summary>
+    Public Sub zbxss()
+        If bzjuli = 0 Then
+            ybx = 0
+            yby = 0
+            zbx = 0
+            zby = 0
+        Else
+            zbx = Int((x - bzjuli * Math.Cos(l * Math.PI / 180)) * jingdu + 0.5) / jingdu
+            zby = Int((y - bzjuli * Math.Sin(l * Math.PI / 180)) * jingdu + 0.5) / jingdu
+            ybx = Int((x + bzjuli * Math.Cos(l * Math.PI / 180)) * jingdu + 0.5) / jingdu
+            yby = Int((y + bzjuli * Math.Sin(l * Math.PI / 180)) * jingdu + 0.5) / jingdu
+        End If
+        x = Int(x * jingdu + 0.5) / jingdu
+        y = Int(y * jingdu + 0.5) / jingdu
+        gcjss()
     End Sub
 
 End Class

@@ -174,6 +174,11 @@ Module Module1
     Public Ca As Double
     Public Ra As Double
     Public Rb As Double
+    Public qxh As Double
+    Public fwj As Double
+    Public jffw As Double
+    Public dzd As Double
+    Public ss As Double
 
     ''' <summary>
     ''' Integrates position and bearing along an element whose curvature runs linearly from 1/Ra at
