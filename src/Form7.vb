@@ -26,7 +26,6 @@ Public Class Form7
         Next
         sw.Close()
         baoch = True
-        Form4.DataGrid1.DataSource = Dt
         Form4.Show()
         Me.Hide()
     End Sub
