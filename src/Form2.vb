@@ -42,8 +42,16 @@ Public Class Form2
     Sub duru()
         pqxgeshu = duwenjian("平曲线", pqx, lspqx)
         ' lspqx keeps the last line: its field count tells the line method, and the 5-field
-        ' straight line (start chainage, start X, start Y, end X, end Y) is read from it by js2.
+        ' straight line (start chainage, start X, start Y, end X, end Y) is read from it, here
+        ' for 反算 as in js2.
         shuzul = lspqx.Length
+        If shuzul = 5 Then
+            kaishi = Val(lspqx(0))
+            qidian_x = Val(lspqx(1))
+            qidian_y = Val(lspqx(2))
+            zongd_x = Val(lspqx(3))
+            zongd_y = Val(lspqx(4))
+        End If
         If shuzul = 7 Then
             xianxing = "xyf"
         Else

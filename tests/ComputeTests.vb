@@ -106,10 +106,9 @@ Public Class ComputeTests
                 FindChainage(4951.277, 4997.176, 150, "左边距中心", 10)
                 OpenProject("反算线元法", Elements1, Elements2)
                 FindChainage(1130.029, 2151.166, 200, "右边距中心", 10)
-                OpenProject("反算直线", StraightLine)
-                Stake("100")
-                FindChainage(1052, 1086, 100, "右边距中心", 10)
-                FindChainage(1068, 1074, 100, "左边距中心", 10)
+                OpenProject("反算直线", "1000,2000,3000,2300,3400")
+                FindChainage(2052, 3086, 1100, "右边距中心", 10)
+                FindChainage(2068, 3074, 1100, "左边距中心", 10)
             End Sub)
     End Sub
 
