@@ -241,8 +241,11 @@ Partial Public Class Form1
 		End If
 	End Sub
 
-	Sub zbxs()
-		jingdu = 1000
+	''' <summary>
+	''' Side stakes at bzjuli along bearing l from the centre x, y, and the centre itself, all rounded
+	''' to 1/jingdu. zbxs shows them; the batch's zbxss tabulates them.
+	''' </summary>
+	Sub bzzb()
 		' With no offset distance, both side stakes come out as zero.
 		If bzjuli = 0 Then
 			ybx = 0
@@ -264,6 +267,11 @@ Partial Public Class Form1
 		End If
 		x = Int(x * jingdu + 0.5) / jingdu
 		y = Int(y * jingdu + 0.5) / jingdu
+	End Sub
+
+	Sub zbxs()
+		jingdu = 1000
+		Call bzzb()
 		'------------------------------------------------------------------------------
 		If ComboBox3.Text = "中心桩" Then
 			TextBox12.Text = x

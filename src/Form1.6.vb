@@ -390,23 +390,11 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The batch counterpart of zbxs: side stakes at bzjuli along bearing l from the centre x, y,
-    ''' all rounded to 1/jingdu, with no screen field written; then the elevation at chainage k.
+    ''' The batch counterpart of zbxs: the side stakes and centre of bzzb, with no screen field
+    ''' written; then the elevation at chainage k.
     ''' </summary>
     Public Sub zbxss()
-        If bzjuli = 0 Then
-            ybx = 0
-            yby = 0
-            zbx = 0
-            zby = 0
-        Else
-            zbx = Int((x - bzjuli * Math.Cos(l * Math.PI / 180)) * jingdu + 0.5) / jingdu
-            zby = Int((y - bzjuli * Math.Sin(l * Math.PI / 180)) * jingdu + 0.5) / jingdu
-            ybx = Int((x + bzjuli * Math.Cos(l * Math.PI / 180)) * jingdu + 0.5) / jingdu
-            yby = Int((y + bzjuli * Math.Sin(l * Math.PI / 180)) * jingdu + 0.5) / jingdu
-        End If
-        x = Int(x * jingdu + 0.5) / jingdu
-        y = Int(y * jingdu + 0.5) / jingdu
+        bzzb()
         gcjss()
     End Sub
 
