@@ -151,9 +151,10 @@ Partial Public Class Form1
 				End If
 			Next i
 
-			' Falling out of the loop leaves i at quxianshu, so i - 1 is the last curve; hz still
-			' holds that last curve's HZ from the first loop.
-			If k > hz Then
+			' Past the last curve's rounded HZ, which the loop above compares with, the loop falls
+			' out and leaves i at quxianshu, so i - 1 is the last curve. dki is compared, as the
+			' elevation of a stake computed above reuses k.
+			If dki > yaoshu(quxianshu - 1, 7) Then
 				i = i - 1
 				d = yaoshu(i, 7)
 				t = yaoshu(i, 8)

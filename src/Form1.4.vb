@@ -39,7 +39,7 @@ Partial Public Class Form1
                     pd(i, 4) = (Val(sqx(i + 1, 1)) - Val(sqx(i, 1))) / (Val(sqx(i + 1, 0)) - Val(sqx(i, 0)))
                 End If
             Next i
-            If sqxgeshu > 3 Then
+            If sqxgeshu >= 3 Then
                 For i = 1 To sqxgeshu
                     If (Str(pd(i, 5)) = "" Or Val(pd(i, 5)) <> 0) Then
                         ' pd(i, 0) is where the next row's curve starts; a station at or before it
@@ -170,10 +170,10 @@ Partial Public Class Form1
         End If
         jsbc = xc
         fwj = x00 * 180 / Math.PI
-        If (x0 < 0 And y0 > 0) Or (x0 < 0 And y0 < 0) Then
+        If (x0 < 0 And y0 >= 0) Or (x0 < 0 And y0 < 0) Then
             fwj = fwj + 180
         End If
-        If x0 > 0 And y0 < 0 Then
+        If x0 >= 0 And y0 < 0 Then
             fwj = fwj + 360
         End If
         jsfwj = fwj
@@ -326,10 +326,10 @@ Partial Public Class Form1
             fslcx = Val(TextBox15.Text)
             fslcy = Val(TextBox16.Text)
             If shuzul = 5 Then
-                jsfwj = Math.Atan((zongd_y - qidian_y) / (zongd_x - qidian_x))
+                jsfwj = Math.Atan2(zongd_y - qidian_y, zongd_x - qidian_x)
                 Dim fwjg, x_jl, y_jl, bc, cha As Double
                 fwjg = jsfwj
-                jsfwj = Math.Atan((fslcy - qidian_y) / (fslcx - qidian_x))
+                jsfwj = Math.Atan2(fslcy - qidian_y, fslcx - qidian_x)
                 bc = Math.Sqrt((fslcx - qidian_x) ^ 2 + (fslcy - qidian_y) ^ 2)
                 ' This is the angle between the line and the point's direction from the start. Its
                 ' cosine part is the distance along the line, and its sine part is the offset,
@@ -368,7 +368,7 @@ L1:
         kaishi = Val(pqx(0, 0))
         jieshu = Val(pqx(pqxgeshu - 1, 3))
         ' The centreline point and bearing are refreshed only while dki lies between the first
-        ' element's start and the last element's end.
+        ' element's start and the last element's end; past either end the search is refused.
         If dki >= kaishi And dki <= jieshu Then
             For i = 0 To pqxgeshu - 1
                 If (dki >= Val(pqx(i, 0)) And dki <= Val(pqx(i, 3))) Then
@@ -395,6 +395,9 @@ L1:
                     e = j * 180 / Math.PI
                 End If
             Next i
+        Else
+            MsgBox("桩号超出范围")
+            Exit Sub
         End If
         x0 = fslcx - x : y0 = fslcy - y
         a1 = x0 : a2 = y0
@@ -406,10 +409,10 @@ L1:
         End If
         jsbc = Math.Abs(a3)
         fwj = x00 * 180 / Math.PI
-        If (a1 < 0 And a2 > 0) Or (a1 < 0 And a2 < 0) Then
+        If (a1 < 0 And a2 >= 0) Or (a1 < 0 And a2 < 0) Then
             fwj = fwj + 180
         End If
-        If a1 > 0 And a2 < 0 Then
+        If a1 >= 0 And a2 < 0 Then
             fwj = fwj + 360
         End If
         jsfwj = fwj

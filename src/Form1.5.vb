@@ -158,9 +158,9 @@ zhongjian:
             End If
         Next i
 
-        ' Past the last HZ the loop leaves i at quxianshu, so stepping back one selects the last
-        ' curve's outgoing straight.
-        If k > hz Then
+        ' Past the last rounded HZ the loop leaves i at quxianshu, so stepping back one selects
+        ' the last curve's outgoing straight.
+        If k > yaoshu(quxianshu - 1, 7) Then
             i -= 1
             d = yaoshu(i, 7)
             t = yaoshu(i, 8)
@@ -189,10 +189,10 @@ zhongjian:
         fwj = bjw * 180 / Math.PI
 
         ' Atan returns only -90..90 degrees. These shifts put the azimuth into the 0..360 range.
-        If dx < 0 And dy > 0 Or dx < 0 And dy < 0 Then
+        If dx < 0 And dy >= 0 Or dx < 0 And dy < 0 Then
             fwj += 180
         End If
-        If dx > 0 And dy < 0 Then
+        If dx >= 0 And dy < 0 Then
             fwj += 360
         End If
         jsfwj = fwj
@@ -240,7 +240,7 @@ zhongjian:
 
             dki = xxkaishi
             If TextBox28.Text <> "" And TextBox29.Text <> "" And buchang <> 0 Then
-                If xxjieshu - xxkaishi > 0 Then
+                If xxjieshu - xxkaishi >= 0 Then
                     ' Rows include both ends. For example, 100 to 200 at step 20 gives Int(5)+1 =
                     ' 6 rows.
                     shuzushuliang = Int((xxjieshu - xxkaishi) / buchang) + 1
@@ -332,8 +332,8 @@ zhongjian:
 
         kaishi = Val(pqx(0, 0))
         jieshu = Val(pqx(pqxgeshu - 1, 3))
-        ' Outside the requested range nothing is recomputed; only the message is shown.
-        If dki >= xxkaishi And dki <= xxjieshu Then
+        ' Outside the elements' chainages nothing is recomputed; only the message is shown.
+        If dki >= kaishi And dki <= jieshu Then
             For i = 0 To pqxgeshu - 1 Step 1
                 ' Bounds are inclusive, so at a shared station the earlier element is used.
                 If dki >= Val(pqx(i, 0)) And dki <= Val(pqx(i, 3)) Then

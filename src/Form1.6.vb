@@ -236,10 +236,10 @@ Partial Public Class Form1
                     End If
                 End If
             Next
-            ' hz still holds the last curve's HZ from the loop above. If the loop runs out without
-            ' Exit For, i equals quxianshu, so i - 1 selects the last curve and the point lies on
-            ' its exit tangent.
-            If k > hz Then
+            ' Past the last curve's rounded HZ, which the loop compares with, the loop runs out
+            ' without Exit For and i equals quxianshu, so i - 1 selects the last curve and the
+            ' point lies on its exit tangent. dki is compared, as gcjss above reuses k.
+            If dki > yaoshu(quxianshu - 1, 7) Then
                 i = i - 1
                 d = yaoshu(i, 7)
                 t = yaoshu(i, 8)
@@ -277,11 +277,11 @@ Partial Public Class Form1
             End If
         Next
 
-        If sqxgeshu > 3 Then
+        If sqxgeshu >= 3 Then
             For i = 1 To sqxgeshu
                 If Str(pdar(i, 5)) = "" Or Val(pdar(i, 5)) <> 0 Then
                     ' Tangent length T = |i1 - i2| * R / 2. pdar(i, 0) is the chainage where the
-                    ' next PVI's vertical curve begins. It is only filled when there are more than
+                    ' next PVI's vertical curve begins. It is only filled when there are at least
                     ' 3 rows.
                     pdar(i, 0) = pdar(i + 1, 1) - Math.Abs(pdar(i + 1, 3) - pdar(i + 1, 4)) * pdar(i + 1, 5) / 2   ' 零曲线长
                 End If

@@ -97,9 +97,9 @@ Partial Public Class Form1
             Dim zifu As String
             Do While objStreamReader.Peek() <> -1
                 zifu = objStreamReader.ReadLine()
-                ' The match is exact and case-sensitive on the whole line, so names differing only
-                ' in spacing or case count as new.
-                If zifu = xmmc Then
+                ' Names differing only in case or trailing spaces name the same folder on Windows,
+                ' so they count as the same project.
+                If String.Equals(RTrim(zifu), RTrim(xmmc), StringComparison.OrdinalIgnoreCase) Then
                     ' Clearing the name makes the second If skip project creation.
                     xmmc = ""
                     MsgBox("文件已存在！")
@@ -162,7 +162,7 @@ Partial Public Class Form1
 
             Dim objStreamWriter As System.IO.StreamWriter
             '创建一个StreamWriter的实例，用以在文件中写入字符
-            objStreamWriter = New System.IO.StreamWriter(mulu & "\工程项目.ly", False, System.Text.Encoding.Default)
+            objStreamWriter = New System.IO.StreamWriter(mulu & "\工程项目.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
 
             '将文本写入文件
             TextLine2 = TextLine2 & xmmc

@@ -93,7 +93,7 @@ Public Class Form2
     ''' </summary>
     Function duwenjian(ByVal wenjian As String, ByVal shuzu(,) As String, ByRef ziduan() As String) As Integer
         Dim hangshu As Integer = 0
-        Dim sr As New System.IO.StreamReader(mulu & "\" & xmmc & "\" & wenjian & ".ly", System.Text.Encoding.GetEncoding("GB2312"))
+        Using sr As New System.IO.StreamReader(mulu & "\" & xmmc & "\" & wenjian & ".ly", System.Text.Encoding.GetEncoding("GB2312"))
         Do While sr.Peek() <> -1
             Dim aline As String = sr.ReadLine()
             If aline <> "" Then
@@ -104,7 +104,7 @@ Public Class Form2
                 hangshu = hangshu + 1
             End If
         Loop
-        sr.Close()
+        End Using
         duwenjian = hangshu
     End Function
 

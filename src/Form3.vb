@@ -97,7 +97,7 @@ Public Class Form3
             ' The file is mulu\xmmc\wjmc.ly. For example, mulu "D:\data", xmmc "A" and wjmc "导线点"
             ' open D:\data\A\导线点.ly. It is read as GB2312 so the Chinese text in it decodes
             ' correctly.
-            Dim reader As New System.IO.StreamReader(mulu & "\" & xmmc & "\" & wjmc & ".ly", System.Text.Encoding.GetEncoding("GB2312"))
+            Using reader As New System.IO.StreamReader(mulu & "\" & xmmc & "\" & wjmc & ".ly", System.Text.Encoding.GetEncoding("GB2312"))
             Dim dr As DataRow
             ' Peek returns -1 only at end of stream, so every line is read, including the last
             ' line when it has no newline.
@@ -151,7 +151,8 @@ Public Class Form3
                     If wjmc = "平曲线" Then
                         If bianji = True Then
                             If xianxing = "jdf" Then
-                                i = 0
+                                ' pqx row i is the row this line adds to Dt, as 打开 numbers them.
+                                i = Dt.Rows.Count
                                 j = 0
                                 If wjmc = "平曲线" Then
                                     lspqx = Split(strdxd, ",")
@@ -176,7 +177,7 @@ Public Class Form3
                             End If
                         End If
                         If xianxing = "xyf" Then
-                            i = 0
+                            i = Dt.Rows.Count
                             j = 0
                             If wjmc = "平曲线" Then
                                 lspqx = Split(strdxd, ",")
@@ -203,7 +204,7 @@ Public Class Form3
                 i = i + 1
                 j = 0
             End While
-            reader.Close()
+            End Using
         End If
         ' This path builds only the vertical curve, traverse point and benchmark tables. The
         ' horizontal curve choice goes to the curve editor instead.
@@ -253,7 +254,7 @@ Public Class Form3
 
 
             ' Same file path and encoding as in the edit path.
-            Dim reader As New System.IO.StreamReader(mulu & "\" & xmmc & "\" & wjmc & ".ly", System.Text.Encoding.GetEncoding("GB2312"))
+            Using reader As New System.IO.StreamReader(mulu & "\" & xmmc & "\" & wjmc & ".ly", System.Text.Encoding.GetEncoding("GB2312"))
             Dim dr As DataRow
             While reader.Peek <> -1
                 Dim str As String
@@ -302,7 +303,7 @@ Public Class Form3
                 i = i + 1
                 j = 0
             End While
-            reader.Close()
+            End Using
         End If
         ' Bound only after every row is added, so Form4 opens with the complete table.
         Form4.DataGrid1.DataSource = Dt

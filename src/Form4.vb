@@ -33,7 +33,7 @@ Public Class Form4
         i = 0
         If wjmc = "平曲线" Then
             If xianxing = "jdf" Then
-                Dim sr2 As StreamReader = New StreamReader(mulu & "\" & xmmc & "\平曲线.ly", System.Text.Encoding.GetEncoding("GB2312"))
+                Using sr2 As StreamReader = New StreamReader(mulu & "\" & xmmc & "\平曲线.ly", System.Text.Encoding.GetEncoding("GB2312"))
                 Do While sr2.Peek() <> -1
                     Dim ss As String
                     ss = sr2.ReadLine()
@@ -61,10 +61,10 @@ Public Class Form4
                     i = i + 1
                     j = 0
                 Loop
-                sr2.Close()
+                End Using
             End If
             If xianxing = "xyf" Then
-                Dim sr2 As StreamReader = New StreamReader(mulu & "\" & xmmc & "\平曲线.ly", System.Text.Encoding.GetEncoding("GB2312"))
+                Using sr2 As StreamReader = New StreamReader(mulu & "\" & xmmc & "\平曲线.ly", System.Text.Encoding.GetEncoding("GB2312"))
                 Do While sr2.Peek() <> -1
                     Dim ss As String
                     ss = sr2.ReadLine()
@@ -91,12 +91,12 @@ Public Class Form4
                     i = i + 1
                     j = 0
                 Loop
-                sr2.Close()
+                End Using
             End If
         End If
         i = 0
         If wjmc = "导线点" Then
-            Dim sr2 As StreamReader = New StreamReader(mulu & "\" & xmmc & "\导线点.ly", System.Text.Encoding.GetEncoding("GB2312"))
+            Using sr2 As StreamReader = New StreamReader(mulu & "\" & xmmc & "\导线点.ly", System.Text.Encoding.GetEncoding("GB2312"))
             Do While sr2.Peek() <> -1
                 Dim ss As String
                 ss = sr2.ReadLine()
@@ -119,11 +119,11 @@ Public Class Form4
                 i = i + 1
                 j = 0
             Loop
-            sr2.Close()
+            End Using
         End If
         i = 0
         If wjmc = "竖曲线" Then
-            Dim sr2 As StreamReader = New StreamReader(mulu & "\" & xmmc & "\竖曲线.ly", System.Text.Encoding.GetEncoding("GB2312"))
+            Using sr2 As StreamReader = New StreamReader(mulu & "\" & xmmc & "\竖曲线.ly", System.Text.Encoding.GetEncoding("GB2312"))
             Do While sr2.Peek() <> -1
                 Dim ss As String
                 ss = sr2.ReadLine()
@@ -146,11 +146,11 @@ Public Class Form4
                 i = i + 1
                 j = 0
             Loop
-            sr2.Close()
+            End Using
         End If
         i = 0
         If wjmc = "水准点" Then
-            Dim sr2 As StreamReader = New StreamReader(mulu & "\" & xmmc & "\水准点.ly", System.Text.Encoding.GetEncoding("GB2312"))
+            Using sr2 As StreamReader = New StreamReader(mulu & "\" & xmmc & "\水准点.ly", System.Text.Encoding.GetEncoding("GB2312"))
             Do While sr2.Peek() <> -1
                 Dim ss As String
                 ss = sr2.ReadLine()
@@ -172,7 +172,7 @@ Public Class Form4
                 i = i + 1
                 j = 0
             Loop
-            sr2.Close()
+            End Using
         End If
         ' Rebinding makes the grid show the rows just added.
         DataGrid1.DataSource = Dt
@@ -185,6 +185,8 @@ Public Class Form4
         For ik = Dt.Rows.Count To 1 Step -1
             Dt.Rows.Item(ik - 1).Delete()
         Next
+        ' A sort made by clicking a column header would outlive its column and break the next file.
+        Dt.DefaultView.Sort = ""
         If wjmc = "导线点" Then
             Dt.Columns.Remove("点号")
             Dt.Columns.Remove("x坐标")
@@ -226,11 +228,10 @@ Public Class Form4
     End Sub
 
     Private Sub Form4_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' Closing is cancelled and the form is only hidden, so this instance and its Dt stay
-        ' alive. Control returns to Form3.
+        ' Closing is cancelled and does what 返回 does, so this instance stays alive, Dt is
+        ' emptied for the next file and control returns to Form3.
         e.Cancel = True
-        Form3.Show()
-        Me.Hide()
+        Call MenuItem2_Click(sender, e)
     End Sub
 
     Private Sub Form4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -242,6 +243,8 @@ Public Class Form4
     ''' Copies the selected row into Form7 and shows only the boxes that this file type uses.
     ''' </summary>
     Private Sub MenuItem3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
+        ' With no row under the selected cell, as in an empty grid, there is nothing to edit.
+        If editCell.RowNumber >= Dt.Rows.Count Then Exit Sub
         If wjmc = "导线点" Then
             Form7.Label1.Text = "点 号："
             Form7.Label2.Text = "X坐标："
@@ -394,8 +397,9 @@ Public Class Form4
             jj = Dt.Columns.Count
             Dim jjj As Integer
             jjj = Dt.Columns.Count
-            ' The grid's current row index is used directly as the Dt row index.
-            Dt.Rows.RemoveAt(Dq)
+            ' The grid shows Dt's default view, which a click on a column header sorts, so the
+            ' grid's current row index is a row of that view.
+            Dt.Rows.Remove(Dt.DefaultView(Dq).Row)
             DataGrid1.Refresh()
             biaoji = "shanchu"
             baoch = False
@@ -404,8 +408,8 @@ Public Class Form4
         ' or "add" from an earlier step. In that case the grid is just re-sorted and saved as it
         ' stands.
         If biaoji = "edit" Or biaoji = "add" Or biaoji = "shanchu" Then
-            ' Rows are held from index 1 upward, so at most 100 rows fit. Row 0 is never used.
-            Dim dxd(100, 10) As String
+            ' Rows are held from index 1 upward, one for each row of Dt. Row 0 is never used.
+            Dim dxd(Dt.Rows.Count, 10) As String
             Dim i As Integer
             Dim j As Integer
             Dim k As Integer
@@ -461,7 +465,7 @@ Public Class Form4
                     Dim yyy As StreamWriter
                     ' The whole file is overwritten, one comma-joined line per row, in sorted
                     ' order.
-                    yyy = New StreamWriter(mulu & "\" & xmmc & "\平曲线.ly", False, System.Text.Encoding.Default)
+                    yyy = New StreamWriter(mulu & "\" & xmmc & "\平曲线.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
                     Dim keyword As String
                     For k = 1 To Dt.Rows.Count
                         keyword = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2) & "," & dxd(k, 3) & "," & dxd(k, 4) & "," & dxd(k, 5) & "," & dxd(k, 6) & "," & dxd(k, 7)
@@ -510,7 +514,7 @@ Public Class Form4
                         Next j
                     Next i
                     Dim yyy As StreamWriter
-                    yyy = New StreamWriter(mulu & "\" & xmmc & "\平曲线.ly", False, System.Text.Encoding.Default)
+                    yyy = New StreamWriter(mulu & "\" & xmmc & "\平曲线.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
                     Dim keyword As String
                     For k = 1 To Dt.Rows.Count
                         keyword = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2) & "," & dxd(k, 3) & "," & dxd(k, 4) & "," & dxd(k, 5) & "," & dxd(k, 6)
@@ -527,7 +531,7 @@ Public Class Form4
                     dxd(i, 2) = DataGrid1.Item(i - 1, 2).ToString
                 Next i
                 Dim yyy As StreamWriter
-                yyy = New StreamWriter(mulu & "\" & xmmc & "\导线点.ly", False, System.Text.Encoding.Default)
+                yyy = New StreamWriter(mulu & "\" & xmmc & "\导线点.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
                 Dim keyword As String
                 For k = 1 To Dt.Rows.Count
                     keyword = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2)
@@ -562,7 +566,7 @@ Public Class Form4
                     Next j
                 Next i
                 Dim yyy As StreamWriter
-                yyy = New StreamWriter(mulu & "\" & xmmc & "\竖曲线.ly", False, System.Text.Encoding.Default)
+                yyy = New StreamWriter(mulu & "\" & xmmc & "\竖曲线.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
                 Dim keyword As String
                 For k = 1 To Dt.Rows.Count
                     keyword = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2)
@@ -577,7 +581,7 @@ Public Class Form4
                     dxd(i, 1) = DataGrid1.Item(i - 1, 1).ToString
                 Next i
                 Dim yyy As StreamWriter
-                yyy = New StreamWriter(mulu & "\" & xmmc & "\水准点.ly", False, System.Text.Encoding.Default)
+                yyy = New StreamWriter(mulu & "\" & xmmc & "\水准点.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
                 Dim keyword As String
                 For k = 1 To Dt.Rows.Count
                     keyword = dxd(k, 0) & "," & dxd(k, 1)
@@ -702,14 +706,14 @@ Public Class Form4
                 rj = Dt.Rows.Count
                 If rj > 0 Then
                     rj = rj - 1
-                    ' DKa, DKb, Xa, Ya, Ca, Ra and Rb are all assigned from the last row before
-                    ' ZBJS is called below. The columns run start chainage, X, Y, end chainage,
+                    ' DKa, DKb, Xa, Ya, Ca, Ra and Rb are all assigned from Dt's last row, the last
+                    ' stored whatever order the grid shows, before ZBJS is called below. The columns run start chainage, X, Y, end chainage,
                     ' start radius, end radius, azimuth.
-                    DKa = Val(DataGrid1.Item(rj, 0).ToString)
-                    DKb = Val(DataGrid1.Item(rj, 3).ToString)
-                    Xa = Val(DataGrid1.Item(rj, 1).ToString)
-                    Ya = Val(DataGrid1.Item(rj, 2).ToString)
-                    Ca = Val(DataGrid1.Item(rj, 6).ToString)
+                    DKa = Val(Dt.Rows(rj)(0).ToString)
+                    DKb = Val(Dt.Rows(rj)(3).ToString)
+                    Xa = Val(Dt.Rows(rj)(1).ToString)
+                    Ya = Val(Dt.Rows(rj)(2).ToString)
+                    Ca = Val(Dt.Rows(rj)(6).ToString)
                     Dim degs, degm, degf, pianjiao, degfh As Double
                     Dim degd As Double
                     ' Ca is stored as DDD.MMSS, not as decimal degrees. It is split into whole
@@ -724,8 +728,8 @@ Public Class Form4
                     degm = degfh
                     f = degs + degf / 60 + degm / 3600
                     Ca = f * pianjiao / 180
-                    Ra = Val(DataGrid1.Item(rj, 4).ToString)
-                    Rb = Val(DataGrid1.Item(rj, 5).ToString)
+                    Ra = Val(Dt.Rows(rj)(4).ToString)
+                    Rb = Val(Dt.Rows(rj)(5).ToString)
                     dki = DKb
                     x = ZBJS(dki, 1)
                     y = ZBJS(dki, 2)
@@ -744,7 +748,7 @@ Public Class Form4
                     Dim vdegf, signa, psigna As Decimal
                     Dim szdegs, szdegf, sztwodigf As String
                     ' The azimuth is written back in the same DDD.MMSS form. Minutes and seconds
-                    ' are padded to two digits, and the hundredths of a second follow unpadded.
+                    ' are padded to two digits, and so are the hundredths of a second but for 0.
                     ' Example: 45.5125 degrees gives "45", then 30.75 minutes gives "30", then 45
                     ' seconds gives "45", with hundredths 0, so the text is "45.30450". The degree
                     ' part is cut from the string form of j at ".", so this relies on "." being
@@ -779,13 +783,16 @@ Public Class Form4
                     End If
                     sztwodigf = (Val(psigna) - Val(signa)) * 100
                     sztwodigf = Int(sztwodigf)
+                    If sztwodigf <> 0 And sztwodigf < 10 Then
+                        sztwodigf = "0" & sztwodigf
+                    End If
 
                     strjiaodu = szdegs & "." & feng & miao & sztwodigf
-                    Form7.TextBox1.Text = DataGrid1.Item(rj, 3).ToString
+                    Form7.TextBox1.Text = Dt.Rows(rj)(3).ToString
                     Form7.TextBox2.Text = Format(x, "0.000")
                     Form7.TextBox3.Text = Format(y, "0.000")
                     Form7.TextBox4.Text = ""
-                    Form7.TextBox5.Text = DataGrid1.Item(rj, 5).ToString
+                    Form7.TextBox5.Text = Dt.Rows(rj)(5).ToString
                     Form7.TextBox6.Text = ""
                     Form7.TextBox7.Text = strjiaodu
 

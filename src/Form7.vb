@@ -8,7 +8,7 @@ Public Class Form7
         Dim shuru() As TextBox = {TextBox1, TextBox2, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox8}
         Dim dr As DataRow
         If biaoji = "edit" Then
-            dr = Dt.Rows(editCell.RowNumber)
+            dr = Dt.DefaultView(editCell.RowNumber).Row
         Else
             dr = Dt.NewRow
         End If
@@ -19,8 +19,8 @@ Public Class Form7
             Dt.Rows.Add(dr)
         End If
 
-        ' One comma-joined line a row, in Form4's encoding.
-        Dim sw As New System.IO.StreamWriter(mulu & "\" & xmmc & "\" & wjmc & ".ly", False, System.Text.Encoding.Default)
+        ' One comma-joined line a row, in the GB2312 that the files are read in.
+        Dim sw As New System.IO.StreamWriter(mulu & "\" & xmmc & "\" & wjmc & ".ly", False, System.Text.Encoding.GetEncoding("GB2312"))
         For Each hang As DataRow In Dt.Rows
             sw.WriteLine(Join(hang.ItemArray, ","))
         Next

@@ -28,7 +28,7 @@ Public Class Form8
                 Dim Dr As DataRow
                 ' The file is read as GB2312, so it must be saved in that encoding for the text to
                 ' decode correctly.
-                Dim sr As IO.StreamReader = New IO.StreamReader(mulu & "\" & xmmc & "\" & wjmc & ".ly", System.Text.Encoding.GetEncoding("GB2312"))
+                Using sr As IO.StreamReader = New IO.StreamReader(mulu & "\" & xmmc & "\" & wjmc & ".ly", System.Text.Encoding.GetEncoding("GB2312"))
                 Dim aline As String
                 Do While sr.Peek <> -1
                     aline = sr.ReadLine
@@ -58,7 +58,7 @@ Public Class Form8
                     i = i + 1
                     j = 0
                 Loop
-                sr.Close()
+                End Using
             End If
             If RadioButton2.Checked = True Then
                 xianxing = "xyf"
@@ -77,7 +77,7 @@ Public Class Form8
                 i = 0
                 j = 0
                 Dim Dr As DataRow
-                Dim sr As IO.StreamReader = New IO.StreamReader(mulu & "\" & xmmc & "\" & wjmc & ".ly", System.Text.Encoding.GetEncoding("GB2312"))
+                Using sr As IO.StreamReader = New IO.StreamReader(mulu & "\" & xmmc & "\" & wjmc & ".ly", System.Text.Encoding.GetEncoding("GB2312"))
                 Dim aline As String
                 Do While sr.Peek <> -1
                     aline = sr.ReadLine
@@ -101,7 +101,7 @@ Public Class Form8
                     i = i + 1
                     j = 0
                 Loop
-                sr.Close()
+                End Using
             End If
         End If
         ' Form4 is the default instance, so the binding to Dt stays in place while forms are

@@ -60,6 +60,31 @@ Public Class ComputeTests
     End Sub
 
     <Fact>
+    Sub A_stake_keeps_to_its_curve_and_profile_near_their_ends()
+        Run(Sub()
+                Dim f = Forms.Form1
+                ' The HZ as shown, 327.825, lies just past the unrounded 327.8248.
+                OpenProject("无竖曲线", RightCurve)
+                Reopen("无竖曲线")
+                Stake("327.825")
+                AssertNear(5116.025, f.TextBox12.Text)
+                AssertNear(5066.987, f.TextBox13.Text)
+                ' At 100 the vertical curve has run 200 m from its start, past the HZ at 151.13.
+                OpenProject("长竖曲线", "100,5000,5000,0,0,200,30.0000,0.0000")
+                Reopen("长竖曲线", "0,100,0", "300,106,20000", "700,98,5000", "1000,100,0")
+                Stake("100")
+                AssertNear(4999.361, f.TextBox12.Text)
+                AssertNear(5007.137, f.TextBox13.Text)
+                Assert.Equal("101", f.TextBox14.Text)
+                Reopen("长竖曲线", "0,100,0", "200,104,6000", "600,104,0")
+                Stake("100")
+                Assert.Equal("102", f.TextBox14.Text)
+                Stake("200")
+                Assert.Equal("103.7", f.TextBox14.Text)
+            End Sub)
+    End Sub
+
+    <Fact>
     Sub A_negative_deflection_turns_the_curve_left()
         Run(Sub()
                 OpenProject("左转", "200,5000,5000,0,0,500,-30.0000,0.0000")
@@ -95,6 +120,10 @@ Public Class ComputeTests
                 Stake("100", "左边桩", "180", "10")
                 Assert.Single(Messages)
                 Assert.StartsWith("你输入的斜交角度有问题！", Messages(0))
+                OpenProject("向南直线", "0,1000,1000,900,1000")
+                Stake("50")
+                AssertNear(950, Forms.Form1.TextBox12.Text)
+                AssertNear(1000, Forms.Form1.TextBox13.Text)
             End Sub)
     End Sub
 
@@ -106,9 +135,15 @@ Public Class ComputeTests
                 FindChainage(4951.277, 4997.176, 150, "左边距中心", 10)
                 OpenProject("反算线元法", Elements1, Elements2)
                 FindChainage(1130.029, 2151.166, 200, "右边距中心", 10)
+                Forms.Form1.TextBox15.Text = "900"
+                Forms.Form1.TextBox16.Text = "1900"
+                Forms.Form1.Button3.PerformClick()
+                Assert.Equal({"桩号超出范围"}, Messages)
                 OpenProject("反算直线", "1000,2000,3000,2300,3400")
                 FindChainage(2052, 3086, 1100, "右边距中心", 10)
                 FindChainage(2068, 3074, 1100, "左边距中心", 10)
+                OpenProject("反算近Y轴直线", "1000,2000,3000,1990,3400")
+                FindChainage(2007.498, 3100.219, 1100, "左边距中心", 10)
             End Sub)
     End Sub
 
@@ -161,16 +196,31 @@ Public Class ComputeTests
     End Sub
 
     <Fact>
-    Sub Batch_refuses_a_missing_step()
+    Sub Batch_refuses_a_missing_step_or_chainages_past_the_elements_and_takes_a_single_chainage()
         Run(Sub()
                 OpenProject("批量无步长", StraightLine)
                 Dim f = Forms.Form1
                 f.TabControl1.SelectedTab = f.TabPage4
+                f.ComboBox5.Text = "中心桩"
                 f.TextBox28.Text = "100"
                 f.TextBox29.Text = "200"
                 f.TextBox25.Text = ""
                 f.Button4.PerformClick()
                 Assert.Equal({"开始和结束桩号或步长错误！"}, Messages)
+
+                f.TextBox29.Text = "100"
+                f.TextBox25.Text = "20"
+                Replies.Enqueue("单桩")
+                f.Button4.PerformClick()
+                Assert.Equal(2, ReadLines("批量无步长", "单桩").Length)
+
+                OpenProject("批量超出", Elements1, Elements2)
+                f.TextBox29.Text = "400"
+                f.TextBox25.Text = "300"
+                Messages.Clear()
+                Replies.Enqueue("超出")
+                f.Button4.PerformClick()
+                Assert.Equal({"桩号超出范围", "保存完毕！"}, Messages)
             End Sub)
     End Sub
 

@@ -30,8 +30,9 @@ Public Class EditTests
     <Fact>
     Sub Edit_shows_each_file_of_the_project_in_the_grid()
         Run(Sub()
-                OpenProject("编辑显示", "200,5000,5000,0,0,500,30.0000,0.0000")
-                For Each choice In {1, 2, 3, 4}
+                OpenProject("编辑显示", "200,5000,5000,0,0,500,30.0000,0.0000", "593.850,5346.410,5200,0,0,500,-30.0000,30.0000")
+                ' 平曲线 last: back on Form1, as Form2's 返回 goes, the curves stand as 编辑 loaded them.
+                For Each choice In {2, 3, 4, 1}
                     EditFile("编辑显示", choice,
                              Sub(f4)
                                  Dim file = ReadLines("编辑显示", Module1.wjmc)
@@ -39,6 +40,17 @@ Public Class EditTests
                                  Assert.Equal(file(0), String.Join(",", Module1.Dt.Rows(0).ItemArray))
                              End Sub)
                 Next
+                Forms.Form1.Show()
+                Stake("150")
+                AssertNear(4949.606, Forms.Form1.TextBox12.Text)
+                AssertNear(5007.035, Forms.Form1.TextBox13.Text)
+                ' Closing Form4 by its close box, then the same file again.
+                EditFile("编辑显示", 2,
+                         Sub(f4)
+                             f4.Close()
+                             Forms.Form3.Button1.PerformClick()
+                             Assert.Equal(ReadLines("编辑显示", "竖曲线").Length, Module1.Dt.Rows.Count)
+                         End Sub)
             End Sub)
     End Sub
 
@@ -61,6 +73,8 @@ Public Class EditTests
                          End Sub)
                 EditFile("添加", 1,
                          Sub(f4)
+                             ' The grid sorted on 起点桩号, descending, as its header sorts it: the last element is on top.
+                             Module1.Dt.DefaultView.Sort = "起点桩号 DESC"
                              f4.MenuItem4.PerformClick()
                              Dim f7 = Forms.Form7
                              Assert.Equal("300", f7.TextBox1.Text)
@@ -98,6 +112,14 @@ Public Class EditTests
                              f7.Button1.PerformClick()
                              Assert.Equal({"D1,4900,4900", "D2,5100,4800"}, ReadLines("修改", "导线点"))
                              Assert.Equal("5100", f4.DataGrid1.Item(1, 1).ToString())
+
+                             ' The grid sorted on 点号, descending, as its header sorts it: D2 is its first row.
+                             Module1.Dt.DefaultView.Sort = "点号 DESC"
+                             f4.DataGrid1.CurrentCell = New DataGridCell(0, 0)
+                             f4.MenuItem3.PerformClick()
+                             f7.TextBox3.Text = "4700"
+                             f7.Button1.PerformClick()
+                             Assert.Equal({"D1,4900,4900", "D2,5100,4700"}, ReadLines("修改", "导线点"))
                          End Sub)
             End Sub)
     End Sub
@@ -109,11 +131,25 @@ Public Class EditTests
                 File.WriteAllLines(DataFile("删除", "竖曲线"), {"400,102,5000", "0,100,0", "600,104,0", "200,104,6000"})
                 EditFile("删除", 2,
                          Sub(f4)
+                             ' The grid sorted on 变坡点桩号, as a click on its header sorts it: 400 is its third row.
+                             Module1.Dt.DefaultView.Sort = "变坡点桩号"
                              f4.DataGrid1.CurrentRowIndex = 2
                              f4.MenuItem5.PerformClick()
                              Assert.Equal({"确定要删除这条记录吗？"}, Messages)
-                             Assert.Equal({"0,100,0", "200,104,6000", "400,102,5000"}, ReadLines("删除", "竖曲线"))
+                             Assert.Equal({"0,100,0", "200,104,6000", "600,104,0"}, ReadLines("删除", "竖曲线"))
                              Assert.Equal(3, Module1.Dt.Rows.Count)
+                         End Sub)
+                File.WriteAllLines(DataFile("删除", "竖曲线"), Enumerable.Range(0, 101).Select(Function(n) n * 10 & ",100,0"))
+                EditFile("删除", 2,
+                         Sub(f4)
+                             f4.MenuItem4.PerformClick()
+                             Forms.Form7.TextBox1.Text = "1010"
+                             Forms.Form7.TextBox2.Text = "100"
+                             Forms.Form7.TextBox3.Text = "0"
+                             Forms.Form7.Button1.PerformClick()
+                             f4.DataGrid1.CurrentRowIndex = 0
+                             f4.MenuItem5.PerformClick()
+                             Assert.Equal(101, ReadLines("删除", "竖曲线").Length)
                          End Sub)
             End Sub)
     End Sub

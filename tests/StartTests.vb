@@ -16,7 +16,7 @@ Public Class StartTests
     <Fact>
     Sub New_project_makes_four_empty_files_lists_it_once_and_opens_Form3()
         Run(Sub()
-                Dim name = "新建" & DateTime.Now.Ticks
+                Dim name = "新建x" & DateTime.Now.Ticks
                 Replies.Enqueue(name)
                 Forms.Form1.MenuItem4.PerformClick()
                 For Each wenjian In {"平曲线", "竖曲线", "导线点", "水准点"}
@@ -25,11 +25,13 @@ Public Class StartTests
                 Assert.True(Forms.Form3.Visible)
                 Assert.Contains(name, Forms.Form2.ListBox1.Items.Cast(Of String)())
 
-                Replies.Enqueue(name)
-                Forms.Form1.MenuItem4.PerformClick()
-                Assert.Equal({"文件已存在！"}, Messages)
+                For Each same In {name, name.ToUpper() & " "}
+                    Replies.Enqueue(same)
+                    Forms.Form1.MenuItem4.PerformClick()
+                Next
+                Assert.Equal({"文件已存在！", "文件已存在！"}, Messages)
                 Dim list = File.ReadAllLines(Module1.mulu & "\工程项目.ly", Encoding.GetEncoding("GB2312"))
-                Assert.Single(list.Where(Function(line) line = name))
+                Assert.Single(list.Where(Function(line) RTrim(line).ToUpper() = name.ToUpper()))
                 Forms.Form3.Hide()
             End Sub)
     End Sub

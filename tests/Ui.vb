@@ -93,6 +93,16 @@ Module Ui
         File.WriteAllLines(DataFile(project, "水准点"), {"BM1,105"}, gb)
         Dim list = Module1.mulu & "\工程项目.ly"
         If Not File.ReadAllLines(list, gb).Contains(project) Then File.AppendAllText(list, project & vbLf, gb)
+        OpenListed(project)
+    End Sub
+
+    ''' <summary>Gives a listed project these 竖曲线 records and opens it again.</summary>
+    Sub Reopen(project As String, ParamArray shuquxian() As String)
+        File.WriteAllLines(DataFile(project, "竖曲线"), shuquxian, Encoding.GetEncoding("GB2312"))
+        OpenListed(project)
+    End Sub
+
+    Private Sub OpenListed(project As String)
         Forms.Form1.MenuItem5.PerformClick()
         Forms.Form2.ListBox1.SelectedItem = project
         Forms.Form2.Button1.PerformClick()
