@@ -180,7 +180,8 @@ Partial Public Class Form1
         Next
 
         ' -------------------------------------------------------------------------------
-        If dki <> 0 Then
+        ' As js asks for its chainage box, so that a table may start at chainage 0.
+        If TextBox28.Text <> "" Then
             k = dki
             For i = 0 To quxianshu - 1
                 ' Curves are assumed ordered by chainage; the first curve whose HZ is not passed

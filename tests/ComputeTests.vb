@@ -198,7 +198,7 @@ Public Class ComputeTests
     <Fact>
     Sub Batch_refuses_a_missing_step_or_chainages_past_the_elements_and_takes_a_single_chainage()
         Run(Sub()
-                OpenProject("批量无步长", StraightLine)
+                OpenProject("批量无步长", RightCurve)
                 Dim f = Forms.Form1
                 f.TabControl1.SelectedTab = f.TabPage4
                 f.ComboBox5.Text = "中心桩"
@@ -208,11 +208,14 @@ Public Class ComputeTests
                 f.Button4.PerformClick()
                 Assert.Equal({"开始和结束桩号或步长错误！"}, Messages)
 
-                f.TextBox29.Text = "100"
+                f.TextBox28.Text = "0"
+                f.TextBox29.Text = "0"
                 f.TextBox25.Text = "20"
                 Replies.Enqueue("单桩")
                 f.Button4.PerformClick()
-                Assert.Equal(2, ReadLines("批量无步长", "单桩").Length)
+                Assert.Equal({"桩号,左边x,左边y,中心x,中心y,右边x,右边y,中心高程", "0,0,0,4800,5000,0,0,100"}, ReadLines("批量无步长", "单桩"))
+
+                f.TextBox28.Text = "100"
 
                 OpenProject("批量超出", Elements1, Elements2)
                 f.TextBox29.Text = "400"
