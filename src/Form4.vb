@@ -707,8 +707,8 @@ Public Class Form4
                 If rj > 0 Then
                     rj = rj - 1
                     ' DKa, DKb, Xa, Ya, Ca, Ra and Rb are all assigned from Dt's last row, the last
-                    ' stored whatever order the grid shows, before ZBJS is called below. The columns run start chainage, X, Y, end chainage,
-                    ' start radius, end radius, azimuth.
+                    ' stored whatever order the grid shows, before ZBJS is called below. The columns
+                    ' run start chainage, X, Y, end chainage, start radius, end radius, azimuth.
                     DKa = Val(Dt.Rows(rj)(0).ToString)
                     DKb = Val(Dt.Rows(rj)(3).ToString)
                     Xa = Val(Dt.Rows(rj)(1).ToString)
