@@ -77,14 +77,13 @@ Partial Public Class Form1
     Public Sub js11()
         'bz20060522
         c = Val(TextBox26.Text)
-        Dim dfduo, fenzhong, fenzhongz, miaoshu, miaoshuz As Decimal
+        Dim dfduo, fenzhong, fenzhongz, miaoshu As Decimal
         ' Angles are typed as D.MMSS. Example: 30.1530 gives 30 + 15/60 + 30/3600 = 30.2583 deg.
         dfduo = Fix(c)                              '度
         fenzhong = Val(c - dfduo) * 100             '分钟
         fenzhongz = Fix(fenzhong)                   'C 种用z 加以区分
         miaoshu = Val(fenzhong - fenzhongz) * 100   '秒
-        miaoshuz = miaoshu
-        c = dfduo + (fenzhongz / 60) + (miaoshuz / 3600)
+        c = dfduo + (fenzhongz / 60) + (miaoshu / 3600)
         bzjuli = Val(TextBox27.Text)  'bz20060521
         quxianshu = pqxgeshu
         Dim qxxh As Integer
@@ -103,16 +102,14 @@ Partial Public Class Form1
             fenzhong = Val(q - dfduo) * 100             '分钟
             fenzhongz = Fix(fenzhong)                   'C 种用z 加以区分
             miaoshu = Val(fenzhong - fenzhongz) * 100   '秒
-            miaoshuz = miaoshu
-            q = dfduo + (fenzhongz / 60) + (miaoshuz / 3600)
+            q = dfduo + (fenzhongz / 60) + (miaoshu / 3600)
 
 
             dfduo = Fix(fwj)                              '度
             fenzhong = Val(fwj - dfduo) * 100             '分钟
             fenzhongz = Fix(fenzhong)                   'C 种用z 加以区分
             miaoshu = Val(fenzhong - fenzhongz) * 100   '秒
-            miaoshuz = miaoshu
-            fwj = dfduo + (fenzhongz / 60) + (miaoshuz / 3600)
+            fwj = dfduo + (fenzhongz / 60) + (miaoshu / 3600)
 
             q = Math.Abs(q)  'bz20060524
 

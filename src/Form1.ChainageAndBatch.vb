@@ -346,9 +346,9 @@ zhongjian:
 
                     Ca = Val(pqx(i, 6))
                     zhengshu = Fix(Ca)
-                    dec = Val(Ca - zhengshu) * 100
+                    dec = (Ca - zhengshu) * 100
                     feens = Fix(dec)
-                    miao = Val(dec - feens) * 100
+                    miao = (dec - feens) * 100
                     f = zhengshu + feens / 60 + miao / 3600
                     Ca = f * Math.PI / 180
                     Ra = Val(pqx(i, 4))

@@ -8,12 +8,11 @@ Partial Public Class Form1
 		c = Val(TextBox8.Text)
 		Dim du, fen As Decimal
 		Dim miao As Decimal
-		Dim fens, miaos As Decimal
+		Dim fens As Decimal
 		du = Fix(c)
 		fens = Val(c - du) * 100
 		fen = Fix(fens)
-		miaos = Val(fens - fen) * 100
-		miao = miaos
+		miao = Val(fens - fen) * 100
 		c = du + fen / 60 + miao / 3600
 		bzjuli = Val(TextBox9.Text)
 		quxianshu = pqxgeshu
@@ -31,14 +30,12 @@ Partial Public Class Form1
 			du = Fix(q)
 			fens = Val(q - du) * 100
 			fen = Fix(fens)
-			miaos = Val(fens - fen) * 100
-			miao = miaos
+			miao = Val(fens - fen) * 100
 			q = du + fen / 60 + miao / 3600
 			du = Fix(f)
 			fens = Val(f - du) * 100
 			fen = Fix(fens)
-			miaos = Val(fens - fen) * 100
-			miao = miaos
+			miao = Val(fens - fen) * 100
 			f = du + fen / 60 + miao / 3600
 			' The sign of the deflection is dropped; g's sign alone turns the outgoing bearing e
 			' clockwise or anticlockwise.

@@ -157,15 +157,14 @@ Partial Public Class Form1
                     Xa = Val(pqx(i, 1))
                     Ya = Val(pqx(i, 2))
                     Ca = Val(pqx(i, 6))
-                    Dim ct, cf, cm, cs, cms As Double
+                    Dim du, fens, fen, miao As Double
                     ' Ca holds packed degrees as ddd.mmss. For example, 45.3015 is 45°30′15″,
                     ' which is 45.504167°, before conversion to radians.
-                    ct = Fix(Ca)
-                    cf = Val(Ca - ct) * 100
-                    cm = Fix(cf)
-                    cs = Val(cf - cm) * 100
-                    cms = cs
-                    f = ct + cm / 60 + cms / 3600
+                    du = Fix(Ca)
+                    fens = (Ca - du) * 100
+                    fen = Fix(fens)
+                    miao = (fens - fen) * 100
+                    f = du + fen / 60 + miao / 3600
                     Ca = f * Math.PI / 180
                     Ra = Val(pqx(i, 4))
                     Rb = Val(pqx(i, 5))

@@ -361,7 +361,7 @@ Partial Public Class Form1
 
     Public Sub fslc1()
         Dim fwj, bc As Double
-        Dim dk_d, dk_f, dk_g, dk_h, dk_i As Double, a As Integer
+        Dim du, fens, fen, miao As Double
         Dim a1, a2, a3, x0, y0, x00 As Double
         k = zhongjianzhi : dki = k
 L1:
@@ -377,21 +377,20 @@ L1:
                     Xa = Val(pqx(i, 1))
                     Ya = Val(pqx(i, 2))
                     Ca = Val(pqx(i, 6))
-                    dk_g = Fix(Ca)
-                    dk_d = Val(Ca - dk_g) * 100
-                    dk_h = Fix(dk_d)
-                    dk_f = Val(dk_d - dk_h) * 100
-                    dk_i = dk_f
+                    du = Fix(Ca)
+                    fens = (Ca - du) * 100
+                    fen = Fix(fens)
+                    miao = (fens - fen) * 100
 
                     ' pqx(i, 6) holds an angle as DDD.MMSS: 45.3015 becomes 45 + 30/60 + 15/3600 =
                     ' 45.504167 degrees.
-                    f = dk_g + dk_h / 60 + dk_i / 3600
+                    f = du + fen / 60 + miao / 3600
                     Ca = f * Math.PI / 180
                     Ra = Val(pqx(i, 4))
                     Rb = Val(pqx(i, 5))
-                    a = 1 : x = ZBJS(dki, a)
-                    a = 2 : y = ZBJS(dki, a)
-                    a = 3 : j = ZBJS(dki, a)
+                    x = ZBJS(dki, 1)
+                    y = ZBJS(dki, 2)
+                    j = ZBJS(dki, 3)
                     e = j * 180 / Math.PI
                 End If
             Next i
