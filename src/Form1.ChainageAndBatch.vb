@@ -353,15 +353,11 @@ zhongjian:
                     Ca = f * Math.PI / 180
                     Ra = Val(pqx(i, 4))
                     Rb = Val(pqx(i, 5))
-                    Dim canshu As Integer
-                    canshu = 1
                     ' ZBJS is called three times with a selector: 1 for x, 2 for y, 3 for
                     ' direction j in radians.
-                    x = ZBJS(dki, canshu)
-                    canshu = 2
-                    y = ZBJS(dki, canshu)
-                    canshu = 3
-                    j = ZBJS(dki, canshu)
+                    x = ZBJS(dki, 1)
+                    y = ZBJS(dki, 2)
+                    j = ZBJS(dki, 3)
                     c = jiao * Math.PI / 180
                     bzjuli = Val(TextBox27.Text)
 

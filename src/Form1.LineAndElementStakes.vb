@@ -169,16 +169,12 @@ Partial Public Class Form1
                     Ra = Val(pqx(i, 4))
                     Rb = Val(pqx(i, 5))
                     '调用子程序计算
-                    Dim XYA As Integer
-                    '求中桩坐标    
-                    XYA = 1
+                    '求中桩坐标
                     ' The third call returns a direction in radians, as the conversion near the
                     ' end shows.
-                    x = ZBJS(dki, XYA)
-                    XYA = 2
-                    y = ZBJS(dki, XYA)
-                    XYA = 3
-                    j = ZBJS(dki, XYA)
+                    x = ZBJS(dki, 1)
+                    y = ZBJS(dki, 2)
+                    j = ZBJS(dki, 3)
                     '调用右边桩标坐标---------------------
                     c = jiao * Math.PI / 180
                     bzjuli = Val(TextBox9.Text)
