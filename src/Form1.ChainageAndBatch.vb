@@ -12,7 +12,6 @@ Partial Public Class Form1
     Sub fslc()
         fsdk = True
         quxianshu = pqxgeshu
-        Dim f1, f2 As Double
         Dim dec As Decimal
         For idx As Integer = 0 To quxianshu - 1
 
@@ -201,7 +200,6 @@ zhongjian:
 
         dw = jsfwj - e
 
-        d = Math.Cos(dw * Math.PI / 180)
         d = jsbc * Math.Cos(dw * Math.PI / 180)
         ' The distance projected onto azimuth e is the station correction. The search repeats
         ' until the correction is within 1 mm.
@@ -290,7 +288,7 @@ zhongjian:
                 Dim dzztb As String
                 dzztb = InputBox("请输入文件名称", "结果保存")
                 If dzztb <> "" Then
-                    Dim b, a As String
+                    Dim a As String
                     Using fs As FileStream = New FileStream(mulu & "\" & xmmc & "\" & dzztb & ".ly", FileMode.Create)
                         Dim sr As StreamReader = New StreamReader(fs)
                         sr.Close()
@@ -322,7 +320,6 @@ zhongjian:
     Public Sub js33()
 
 
-        jieshu = Val(pqx(pqxgeshu, 3))
         If TextBox27.Text = "" Then bzjuli = 0
 
         jiao = Val(TextBox26.Text)

@@ -136,8 +136,6 @@ Partial Public Class Form1
     End Sub
 
     Sub js3()
-        '设置结束桩号.
-        jieshu = Val(pqx(pqxgeshu, 3))
         '求边桩偏距
         If TextBox9.Text = "" Then
             bzjuli = 0
@@ -145,6 +143,7 @@ Partial Public Class Form1
         jiao = Val(TextBox8.Text)
         a = bzjuli
         kaishi = Val(pqx(0, 0))
+        '设置结束桩号.
         jieshu = Val(pqx(pqxgeshu - 1, 3))
         ' The chainage must lie between the start of the first element and the end of the last.
         If dki >= kaishi And dki <= jieshu Then

@@ -416,7 +416,6 @@ L1:
         End If
         jsfwj = fwj
         bc = jsfwj - e
-        d = Math.Cos(bc * Math.PI / 180)
         d = jsbc * Math.Cos(bc * Math.PI / 180)
         ' Moves the trial chainage by the along-tangent part of the distance to the target; this
         ' repeats until that step is within 1 mm.

@@ -25,24 +25,18 @@ Public Class Form3
         ' Cleared so that a name left over from an earlier click cannot choose the columns or the
         ' file.
         wjmc = ""
-        Dim li As Integer
-        Dim ll As Integer
         If bianji = True Then
             If RadioButton1.Checked = True Then
                 wjmc = "平曲线"
-                li = 8
             End If
             If RadioButton2.Checked = True Then
                 wjmc = "竖曲线"
-                li = 3
             End If
             If RadioButton3.Checked = True Then
                 wjmc = "导线点"
-                li = 3
             End If
             If RadioButton4.Checked = True Then
                 wjmc = "水准点"
-                li = 2
             End If
             If wjmc = "导线点" Then
                 Dim colData As DataColumn() = New DataColumn(2) {}
@@ -219,15 +213,12 @@ Public Class Form3
             End If
             If RadioButton2.Checked = True Then
                 wjmc = "竖曲线"
-                ll = 3
             End If
             If RadioButton3.Checked = True Then
                 wjmc = "导线点"
-                ll = 3
             End If
             If RadioButton4.Checked = True Then
                 wjmc = "水准点"
-                ll = 2
             End If
             If wjmc = "导线点" Then
                 Dim colData As DataColumn() = New DataColumn(2) {}

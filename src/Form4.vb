@@ -393,10 +393,6 @@ Public Class Form4
         ' Style 4 asks Yes/No, and 6 is the Yes answer.
         If MsgBox("确定要删除这条记录吗？", 4, "警告") = 6 Then
             Dim Dq As Integer = DataGrid1.CurrentRowIndex
-            Dim jj As Integer
-            jj = Dt.Columns.Count
-            Dim jjj As Integer
-            jjj = Dt.Columns.Count
             ' The grid shows Dt's default view, which a click on a column header sorts, so the
             ' grid's current row index is a row of that view.
             Dt.Rows.Remove(Dt.DefaultView(Dq).Row)
