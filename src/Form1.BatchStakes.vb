@@ -124,10 +124,9 @@ Partial Public Class Form1
             ' JD forward to HZ. The (p1 - p2)/sin(q) term is zero when s = qxh, and q = 0 divides
             ' by zero.
             t1 = (r + p1) * Math.Tan(q / 2 * Math.PI / 180) + q1 - (p1 - p2) / Math.Sin(q * Math.PI / 180)
-            ' 28.6479 is 90/pi, so each term is one transition's deflection in degrees. Example: s
-            ' = 60, r = 300 gives 5.73 deg. A negative cl means the deflection q is too small for
-            ' the transitions.
-            cl = (q - (28.64788975654116 * s / r + 28.64788975654116 * qxh / r)) * Math.PI * r / 180
+            ' 90/π·s/r is one transition's deflection in degrees. Example: s = 60, r = 300 gives
+            ' 5.73 deg. A negative cl means the deflection q is too small for the transitions.
+            cl = (q - (90 / Math.PI * s / r + 90 / Math.PI * qxh / r)) * Math.PI * r / 180
             t2 = (r + p2) * Math.Tan(q / 2 * Math.PI / 180) + q2 - (p2 - p1) / Math.Sin(q * Math.PI / 180)
             ' Steps back from the JD along the incoming bearing by t1. The ZH coordinates are read
             ' from jsx/jsy into u/v.

@@ -390,8 +390,7 @@ Public Class Form4
     End Sub
 
     Private Sub MenuItem5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
-        ' Style 4 asks Yes/No, and 6 is the Yes answer.
-        If MsgBox("确定要删除这条记录吗？", 4, "警告") = 6 Then
+        If MsgBox("确定要删除这条记录吗？", MsgBoxStyle.YesNo, "警告") = MsgBoxResult.Yes Then
             Dim Dq As Integer = DataGrid1.CurrentRowIndex
             ' The grid shows Dt's default view, which a click on a column header sorts, so the
             ' grid's current row index is a row of that view.
@@ -710,20 +709,18 @@ Public Class Form4
                     Xa = Val(Dt.Rows(rj)(1).ToString)
                     Ya = Val(Dt.Rows(rj)(2).ToString)
                     Ca = Val(Dt.Rows(rj)(6).ToString)
-                    Dim degs, degm, degf, pianjiao, degfh As Double
+                    Dim degs, degm, degf As Double
                     Dim degd As Double
                     ' Ca is stored as DDD.MMSS, not as decimal degrees. It is split into whole
-                    ' degrees, minutes and seconds and then turned into radians, with pianjiao
-                    ' used as π. Example: 123.4530 gives 123, 45 minutes and 30 seconds, so 123 +
-                    ' 45/60 + 30/3600 = 123.758333 degrees, about 2.16 radians.
-                    pianjiao = 3.141592654
+                    ' degrees, minutes and seconds and then turned into radians. Example: 123.4530
+                    ' gives 123, 45 minutes and 30 seconds, so 123 + 45/60 + 30/3600 = 123.758333
+                    ' degrees, about 2.16 radians.
                     degs = Fix(Ca)
-                    degd = Val(Ca - degs) * 100
+                    degd = (Ca - degs) * 100
                     degf = Fix(degd)
-                    degfh = Val(degd - degf) * 100
-                    degm = degfh
+                    degm = (degd - degf) * 100
                     f = degs + degf / 60 + degm / 3600
-                    Ca = f * pianjiao / 180
+                    Ca = f * pi / 180
                     Ra = Val(Dt.Rows(rj)(4).ToString)
                     Rb = Val(Dt.Rows(rj)(5).ToString)
                     dki = DKb
@@ -733,7 +730,7 @@ Public Class Form4
                     ' The third ZBJS result is treated as radians here and turned into degrees.
                     ' The loop brings it down to at most 360, and a negative value gets 360 added
                     ' once.
-                    j = j * 180 / pianjiao
+                    j = j * 180 / pi
                     Do While j > 360
                         j = j - 360
                     Loop

@@ -1,7 +1,7 @@
 Module Module1
 
     Public zhongjianzhi As Double
-    Const pi As Double = 3.141592654
+    Public Const pi As Double = 3.141592654
     '定义最常用的共用参数
     Public jdzh As Double   '交点桩号
     Public pqxgeshu As Integer '平曲线个数
