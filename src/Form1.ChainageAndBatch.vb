@@ -1,6 +1,5 @@
 Imports System.Text
 Imports System.IO
-Imports System.Data.OleDb
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
@@ -296,7 +295,7 @@ zhongjian:
                     Dim fd As StreamWriter
                     ' Encoding.Default is the system ANSI code page, so the Chinese header row is
                     ' written in that page.
-                    fd = New StreamWriter(mulu & "\" & xmmc & "\" & dzztb & ".ly", False, System.Text.ASCIIEncoding.Default)
+                    fd = New StreamWriter(mulu & "\" & xmmc & "\" & dzztb & ".ly", False, System.Text.Encoding.Default)
                     For i = 0 To shuzushuliang Step 1
                         a = jsjg(i, 1) & "," & jsjg(i, 2) & "," & jsjg(i, 3) & "," & jsjg(i, 4) & "," & jsjg(i, 5) & "," & jsjg(i, 6) & "," & jsjg(i, 7) & "," & jsjg(i, 8)
                         fd.WriteLine(a)
