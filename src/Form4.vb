@@ -457,16 +457,16 @@ Public Class Form4
                             End If
                         Next j
                     Next i
-                    Dim yyy As StreamWriter
+                    Dim sw As StreamWriter
                     ' The whole file is overwritten, one comma-joined line per row, in sorted
                     ' order.
-                    yyy = New StreamWriter(mulu & "\" & xmmc & "\平曲线.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
-                    Dim keyword As String
+                    sw = New StreamWriter(mulu & "\" & xmmc & "\平曲线.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
+                    Dim aline As String
                     For k = 1 To Dt.Rows.Count
-                        keyword = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2) & "," & dxd(k, 3) & "," & dxd(k, 4) & "," & dxd(k, 5) & "," & dxd(k, 6) & "," & dxd(k, 7)
-                        yyy.WriteLine(keyword)
+                        aline = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2) & "," & dxd(k, 3) & "," & dxd(k, 4) & "," & dxd(k, 5) & "," & dxd(k, 6) & "," & dxd(k, 7)
+                        sw.WriteLine(aline)
                     Next
-                    yyy.Close()
+                    sw.Close()
                 End If
                 If xianxing = "xyf" Then
                     For i = 1 To Dt.Rows.Count
@@ -508,14 +508,14 @@ Public Class Form4
                             End If
                         Next j
                     Next i
-                    Dim yyy As StreamWriter
-                    yyy = New StreamWriter(mulu & "\" & xmmc & "\平曲线.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
-                    Dim keyword As String
+                    Dim sw As StreamWriter
+                    sw = New StreamWriter(mulu & "\" & xmmc & "\平曲线.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
+                    Dim aline As String
                     For k = 1 To Dt.Rows.Count
-                        keyword = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2) & "," & dxd(k, 3) & "," & dxd(k, 4) & "," & dxd(k, 5) & "," & dxd(k, 6)
-                        yyy.WriteLine(keyword)
+                        aline = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2) & "," & dxd(k, 3) & "," & dxd(k, 4) & "," & dxd(k, 5) & "," & dxd(k, 6)
+                        sw.WriteLine(aline)
                     Next
-                    yyy.Close()
+                    sw.Close()
                 End If
             End If
             ' Traverse points are saved in grid order without sorting.
@@ -525,14 +525,14 @@ Public Class Form4
                     dxd(i, 1) = DataGrid1.Item(i - 1, 1).ToString
                     dxd(i, 2) = DataGrid1.Item(i - 1, 2).ToString
                 Next i
-                Dim yyy As StreamWriter
-                yyy = New StreamWriter(mulu & "\" & xmmc & "\导线点.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
-                Dim keyword As String
+                Dim sw As StreamWriter
+                sw = New StreamWriter(mulu & "\" & xmmc & "\导线点.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
+                Dim aline As String
                 For k = 1 To Dt.Rows.Count
-                    keyword = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2)
-                    yyy.WriteLine(keyword)
+                    aline = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2)
+                    sw.WriteLine(aline)
                 Next
-                yyy.Close()
+                sw.Close()
             End If
             If wjmc = "竖曲线" Then
                 For i = 1 To Dt.Rows.Count
@@ -560,14 +560,14 @@ Public Class Form4
                         End If
                     Next j
                 Next i
-                Dim yyy As StreamWriter
-                yyy = New StreamWriter(mulu & "\" & xmmc & "\竖曲线.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
-                Dim keyword As String
+                Dim sw As StreamWriter
+                sw = New StreamWriter(mulu & "\" & xmmc & "\竖曲线.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
+                Dim aline As String
                 For k = 1 To Dt.Rows.Count
-                    keyword = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2)
-                    yyy.WriteLine(keyword)
+                    aline = dxd(k, 0) & "," & dxd(k, 1) & "," & dxd(k, 2)
+                    sw.WriteLine(aline)
                 Next
-                yyy.Close()
+                sw.Close()
             End If
             ' Benchmarks are also saved in grid order without sorting.
             If wjmc = "水准点" Then
@@ -575,14 +575,14 @@ Public Class Form4
                     dxd(i, 0) = DataGrid1.Item(i - 1, 0).ToString
                     dxd(i, 1) = DataGrid1.Item(i - 1, 1).ToString
                 Next i
-                Dim yyy As StreamWriter
-                yyy = New StreamWriter(mulu & "\" & xmmc & "\水准点.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
-                Dim keyword As String
+                Dim sw As StreamWriter
+                sw = New StreamWriter(mulu & "\" & xmmc & "\水准点.ly", False, System.Text.Encoding.GetEncoding("GB2312"))
+                Dim aline As String
                 For k = 1 To Dt.Rows.Count
-                    keyword = dxd(k, 0) & "," & dxd(k, 1)
-                    yyy.WriteLine(keyword)
+                    aline = dxd(k, 0) & "," & dxd(k, 1)
+                    sw.WriteLine(aline)
                 Next
-                yyy.Close()
+                sw.Close()
             End If
             ' xianshi only appends rows, so Dt is emptied first; without this, every row would
             ' show twice. Reloading from the file makes the grid show the sorted order.
