@@ -254,66 +254,66 @@ Partial Public Class Form1
     End Sub
 
     Public Sub gcjss()
-        Dim pdbdr, pdbdc, pdbdk, pdbdl, pdbdp, pdk, pdh, pdbdx As Double
-        Dim pdar(sqxgeshu, 6) As Double
+        Dim shang, xia, l, chang, cha, xie, hou, zhong As Double
+        Dim pd(sqxgeshu, 6) As Double
         ' A row with an empty or zero radius gets zero grades. Any row with a radius reads the
         ' rows before and after it, so the first and last rows must have zero radius.
         For i = 0 To sqxgeshu - 1
             If sqx(i, 2) = "" Or sqx(i, 2) = "0" Then
-                pdar(i, 1) = Val(sqx(i, 0))     ' 里程
-                pdar(i, 2) = Val(sqx(i, 1))     ' 桩号
-                pdar(i, 5) = Val(sqx(i, 2))     ' 平曲线半径
-                pdar(i, 3) = 0
-                pdar(i, 4) = 0
+                pd(i, 1) = Val(sqx(i, 0))     ' 里程
+                pd(i, 2) = Val(sqx(i, 1))     ' 高程
+                pd(i, 5) = Val(sqx(i, 2))     ' 竖曲线半径
+                pd(i, 3) = 0
+                pd(i, 4) = 0
             Else
-                pdar(i, 1) = Val(sqx(i, 0))
-                pdar(i, 2) = Val(sqx(i, 1))
-                pdar(i, 5) = Val(sqx(i, 2))     ' 平曲线半径
-                pdar(i, 3) = (Val(sqx(i, 1)) - Val(sqx(i - 1, 1))) / (Val(sqx(i, 0)) - Val(sqx(i - 1, 0)))
-                pdar(i, 4) = (Val(sqx(i + 1, 1)) - Val(sqx(i, 1))) / (Val(sqx(i + 1, 0)) - Val(sqx(i, 0)))
+                pd(i, 1) = Val(sqx(i, 0))
+                pd(i, 2) = Val(sqx(i, 1))
+                pd(i, 5) = Val(sqx(i, 2))     ' 竖曲线半径
+                pd(i, 3) = (Val(sqx(i, 1)) - Val(sqx(i - 1, 1))) / (Val(sqx(i, 0)) - Val(sqx(i - 1, 0)))
+                pd(i, 4) = (Val(sqx(i + 1, 1)) - Val(sqx(i, 1))) / (Val(sqx(i + 1, 0)) - Val(sqx(i, 0)))
             End If
         Next
 
         If sqxgeshu >= 3 Then
             For i = 1 To sqxgeshu
-                If Str(pdar(i, 5)) = "" Or Val(pdar(i, 5)) <> 0 Then
-                    ' Tangent length T = |i1 - i2| * R / 2. pdar(i, 0) is the chainage where the
+                If Str(pd(i, 5)) = "" Or pd(i, 5) <> 0 Then
+                    ' Tangent length T = |i1 - i2| * R / 2. pd(i, 0) is the chainage where the
                     ' next PVI's vertical curve begins. It is only filled when there are at least
                     ' 3 rows.
-                    pdar(i, 0) = pdar(i + 1, 1) - Math.Abs(pdar(i + 1, 3) - pdar(i + 1, 4)) * pdar(i + 1, 5) / 2   ' 零曲线长
+                    pd(i, 0) = pd(i + 1, 1) - Math.Abs(pd(i + 1, 3) - pd(i + 1, 4)) * pd(i + 1, 5) / 2   ' 零曲线长
                 End If
             Next
         End If
         '------------------------------------------------------------
         '  求
         If Str(k) <> "" Then
-            pdbdk = k
+            l = k
             For i = 1 To sqxgeshu
-                If pdbdk <= pdar(i, 0) Then
-                    pdbdr = pdar(i, 3)
-                    pdbdc = pdar(i, 4)
-                    pdbdl = pdar(i, 5)
-                    pdk = pdar(i, 1)
-                    pdh = pdar(i, 2)
-                    pdbdp = pdbdr - pdbdc
-                    pdbdx = Math.Abs(pdbdp) * pdbdl / 2
-                    ' pdbdl takes the sign of i1 - i2: positive for a crest, where x^2/2R is
+                If l <= pd(i, 0) Then
+                    shang = pd(i, 3)
+                    xia = pd(i, 4)
+                    chang = pd(i, 5)
+                    xie = pd(i, 1)
+                    hou = pd(i, 2)
+                    cha = shang - xia
+                    zhong = Math.Abs(cha) * chang / 2
+                    ' chang takes the sign of i1 - i2: positive for a crest, where x^2/2R is
                     ' subtracted, and negative for a sag.
-                    pdbdl = pdbdl * Math.Abs(pdbdp) / pdbdp
+                    chang = chang * Math.Abs(cha) / cha
 
-                    If pdbdk <= pdk - pdbdx Then
+                    If l <= xie - zhong Then
                         k = 0
-                    ElseIf pdbdk >= pdk + pdbdx Then
+                    ElseIf l >= xie + zhong Then
                         k = 0
-                        pdbdr = pdbdc
+                        shang = xia
                     Else
                         ' k becomes x, the distance from the start of the vertical curve. Example:
                         ' i1 = 0.02, i2 = -0.01, R = 10000 gives T = 150, so x runs from 0 to 300.
-                        k = pdbdk - pdk + pdbdx
+                        k = l - xie + zhong
                     End If
                     ' Rounded to 0.001 m. k is shared, so after this call it no longer holds the
                     ' chainage.
-                    gc = Int((pdh - (pdk - pdbdk) * pdbdr - k ^ 2 / 2 / pdbdl) * 1000 + 0.5) / 1000
+                    gc = Int((hou - (xie - l) * shang - k ^ 2 / 2 / chang) * 1000 + 0.5) / 1000
                     Exit For
                 End If
             Next

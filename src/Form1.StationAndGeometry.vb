@@ -41,7 +41,7 @@ Partial Public Class Form1
             Next i
             If sqxgeshu >= 3 Then
                 For i = 1 To sqxgeshu
-                    If (Str(pd(i, 5)) = "" Or Val(pd(i, 5)) <> 0) Then
+                    If (Str(pd(i, 5)) = "" Or pd(i, 5) <> 0) Then
                         ' pd(i, 0) is where the next row's curve starts; a station at or before it
                         ' is governed by row i in the lookup below.
                         pd(i, 0) = pd(i + 1, 1) - Math.Abs(pd(i + 1, 3) - pd(i + 1, 4)) * pd(i + 1, 5) / 2
