@@ -27,16 +27,15 @@ Partial Public Class Form1
             End If
         End If
 
-        Dim jiaodu1, jiaodu3 As Double
-        ' jiaodu1 is the stake direction on the right of forward travel; jiaodu3 is the opposite
-        ' side.
+        Dim fwj, fwjzy As Double
+        ' fwj is the stake direction on the right of forward travel; fwjzy is the opposite side.
         If xiejiaojiaodu > 0 And xiejiaojiaodu < 180 Then
-            jiaodu1 = jsfwj + xiejiaojiaodu
+            fwj = jsfwj + xiejiaojiaodu
 
-            jiaodu3 = jiaodu1 - 180
+            fwjzy = fwj - 180
 
-            If jiaodu3 < 0 Then
-                jiaodu3 = jiaodu3 + 360
+            If fwjzy < 0 Then
+                fwjzy = fwjzy + 360
             End If
 
         End If
@@ -56,14 +55,14 @@ Partial Public Class Form1
         If bzjuli > 0 Then
             If ComboBox5.Text = "中边桩" Then
 
-                zbzs(zx2, zy2, jiaodu3, bzjuli)
+                zbzs(zx2, zy2, fwjzy, bzjuli)
 
                 zbx = Int(jsx * jingdu + 0.5) / jingdu
                 zby = Int(jsy * jingdu + 0.5) / jingdu
 
             End If
             If ComboBox5.Text = "中边桩" Then
-                zbzs(zx2, zy2, jiaodu1, bzjuli)
+                zbzs(zx2, zy2, fwj, bzjuli)
                 ybx = Int(jsx * jingdu + 0.5) / jingdu
                 yby = Int(jsy * jingdu + 0.5) / jingdu
             End If

@@ -58,10 +58,10 @@ Partial Public Class Form1
             End If
         End If
 
-        Dim dk_llg As Double
-        dk_llg = dki
+        Dim licheng As Double
+        licheng = dki
         '计算中桩-------------------------------------
-        Call zbzs(qidian_x, qidian_y, jsfwj, dk_llg - kaishi)
+        Call zbzs(qidian_x, qidian_y, jsfwj, licheng - kaishi)
         zx2 = jsx
         zy2 = jsy
 
@@ -117,7 +117,7 @@ Partial Public Class Form1
         End If
 
         '计算前进方向
-        k = dk_llg
+        k = licheng
         ' A single wrap in each direction, so this covers only angles within one turn outside
         ' 0–360.
         If jsfwj < 0 Then
