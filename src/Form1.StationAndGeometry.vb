@@ -128,33 +128,23 @@ Partial Public Class Form1
 #End Region
 #Region "坐标增算模块"
     Public Sub zbzs(ByVal a_x As Double, ByVal a_y As Double, ByVal fwj As Double, ByVal bc As Double)
-        Dim a, x_bc, y_bc, x_a, y_a As Double
-        x_a = a_x : y_a = a_y : a = bc
+        Dim x_bc, y_bc As Double
         ' The bearing is measured from the X axis toward Y, so X takes the cosine.
-        x_bc = a * Math.Cos(fwj * Math.PI / 180)
+        x_bc = bc * Math.Cos(fwj * Math.PI / 180)
 
-        y_bc = a * Math.Sin(fwj * Math.PI / 180)
-        jsx = x_a + x_bc
-        jsy = y_a + y_bc
+        y_bc = bc * Math.Sin(fwj * Math.PI / 180)
+        jsx = a_x + x_bc
+        jsy = a_y + y_bc
         ' Rounds to 4 decimals, with halves going upward for either sign.
-        If (jsx > 0) Then
-            jsx = Int(jsx * 10000 + 0.5) / 10000
-        Else
-            jsx = Int(jsx * 10000 + 0.5) / 10000
-        End If
-        If (jsy > 0) Then
-            jsy = Int(jsy * 10000 + 0.5) / 10000
-        Else
-            jsy = Int(jsy * 10000 + 0.5) / 10000
-        End If
+        jsx = Int(jsx * 10000 + 0.5) / 10000
+        jsy = Int(jsy * 10000 + 0.5) / 10000
     End Sub
 #End Region
 
 #Region "坐标反算模块"
     Public Sub zbfs(ByVal a_x As Double, ByVal a_y As Double, ByVal b_x As Double, ByVal b_y As Double)
-        Dim xa, ya, x0, y0, x00, xc, fwj As Double
+        Dim xa, ya, x00, xc, fwj As Double
         xa = b_x - a_x : ya = b_y - a_y
-        x0 = xa : y0 = ya
         ' Atan returns -90 to 90 degrees, and the quadrant is fixed below. Example: dx -3, dy 4
         ' gives -53.13, plus 180 is 126.87.
         x00 = Math.Atan(ya / xa)
@@ -170,10 +160,10 @@ Partial Public Class Form1
         End If
         jsbc = xc
         fwj = x00 * 180 / Math.PI
-        If (x0 < 0 And y0 >= 0) Or (x0 < 0 And y0 < 0) Then
+        If (xa < 0 And ya >= 0) Or (xa < 0 And ya < 0) Then
             fwj = fwj + 180
         End If
-        If x0 >= 0 And y0 < 0 Then
+        If xa >= 0 And ya < 0 Then
             fwj = fwj + 360
         End If
         jsfwj = fwj
@@ -362,7 +352,7 @@ Partial Public Class Form1
     Public Sub fslc1()
         Dim fwj, bc As Double
         Dim du, fens, fen, miao As Double
-        Dim a1, a2, a3, x0, y0, x00 As Double
+        Dim a3, x0, y0, x00 As Double
         k = zhongjianzhi : dki = k
 L1:
         kaishi = Val(pqx(0, 0))
@@ -399,7 +389,6 @@ L1:
             Exit Sub
         End If
         x0 = fslcx - x : y0 = fslcy - y
-        a1 = x0 : a2 = y0
         x00 = Math.Atan(y0 / x0)
         If Math.Abs(x0) > Math.Abs(y0) Then
             a3 = x0 / Math.Cos(x00)
@@ -408,10 +397,10 @@ L1:
         End If
         jsbc = Math.Abs(a3)
         fwj = x00 * 180 / Math.PI
-        If (a1 < 0 And a2 >= 0) Or (a1 < 0 And a2 < 0) Then
+        If (x0 < 0 And y0 >= 0) Or (x0 < 0 And y0 < 0) Then
             fwj = fwj + 180
         End If
-        If a1 >= 0 And a2 < 0 Then
+        If x0 >= 0 And y0 < 0 Then
             fwj = fwj + 360
         End If
         jsfwj = fwj
