@@ -70,8 +70,6 @@ Partial Public Class Form1
 
         Dim objStreamReader As New System.IO.StreamReader(mulu & "\工程项目.ly", System.Text.Encoding.GetEncoding("GB2312"))
 
-        Dim TextLine As String
-        TextLine = ""
         Dim zifu As String
         Do While objStreamReader.Peek() <> -1
             zifu = objStreamReader.ReadLine()
@@ -80,7 +78,7 @@ Partial Public Class Form1
 
         objStreamReader.Close()
 
-        Form2.ListBox1.Text = Trim(TextLine)
+        Form2.ListBox1.Text = ""
         Form2.Show()
         ' The main form is only hidden, so it stays alive while Form2 is shown.
         Call Me.Hide()
@@ -92,8 +90,6 @@ Partial Public Class Form1
         If xmmc <> "" Then
             '先检测列表中是否已有同名项目
             Dim objStreamReader As New System.IO.StreamReader(mulu & "\工程项目.ly", System.Text.Encoding.GetEncoding("GB2312"))
-            Dim TextLine As String
-            TextLine = ""
             Dim zifu As String
             Do While objStreamReader.Peek() <> -1
                 zifu = objStreamReader.ReadLine()
@@ -113,29 +109,27 @@ Partial Public Class Form1
 
         If xmmc <> "" Then
 
-            Dim gcxmmc As String
-            gcxmmc = xmmc
 
             '创建目录
-            System.IO.Directory.CreateDirectory(mulu & "\" & gcxmmc)
+            System.IO.Directory.CreateDirectory(mulu & "\" & xmmc)
 
             '创建各个文件
-            Using myStream As System.IO.FileStream = New System.IO.FileStream(mulu & "\" & gcxmmc & "\导线点.ly", System.IO.FileMode.Create)
+            Using myStream As System.IO.FileStream = New System.IO.FileStream(mulu & "\" & xmmc & "\导线点.ly", System.IO.FileMode.Create)
                 Dim mysRead As System.IO.StreamReader = New System.IO.StreamReader(myStream)
                 mysRead.Close()
             End Using
 
-            Using myStream As System.IO.FileStream = New System.IO.FileStream(mulu & "\" & gcxmmc & "\平曲线.ly", System.IO.FileMode.Create)
+            Using myStream As System.IO.FileStream = New System.IO.FileStream(mulu & "\" & xmmc & "\平曲线.ly", System.IO.FileMode.Create)
                 Dim mysRead As System.IO.StreamReader = New System.IO.StreamReader(myStream)
                 mysRead.Close()
             End Using
 
-            Using myStream As System.IO.FileStream = New System.IO.FileStream(mulu & "\" & gcxmmc & "\竖曲线.ly", System.IO.FileMode.Create)
+            Using myStream As System.IO.FileStream = New System.IO.FileStream(mulu & "\" & xmmc & "\竖曲线.ly", System.IO.FileMode.Create)
                 Dim mysRead As System.IO.StreamReader = New System.IO.StreamReader(myStream)
                 mysRead.Close()
             End Using
 
-            Using myStream As System.IO.FileStream = New System.IO.FileStream(mulu & "\" & gcxmmc & "\水准点.ly", System.IO.FileMode.Create)
+            Using myStream As System.IO.FileStream = New System.IO.FileStream(mulu & "\" & xmmc & "\水准点.ly", System.IO.FileMode.Create)
                 Dim mysRead As System.IO.StreamReader = New System.IO.StreamReader(myStream)
                 mysRead.Close()
             End Using
@@ -145,7 +139,6 @@ Partial Public Class Form1
             objStreamReader2 = New System.IO.StreamReader(mulu & "\工程项目.ly", System.Text.Encoding.GetEncoding("GB2312"))
             Dim TextLine2 As String
             TextLine2 = ""
-            TextLine2 = Trim(TextLine2)
             Dim jishu As Integer
             jishu = 0
             Do While objStreamReader2.Peek() <> -1
@@ -171,8 +164,6 @@ Partial Public Class Form1
             objStreamWriter.Close()
             Dim objStreamReader As New System.IO.StreamReader(mulu & "\工程项目.ly", System.Text.Encoding.GetEncoding("GB2312"))
 
-            Dim TextLine As String
-            TextLine = ""
             Dim zifu As String
             Do While objStreamReader.Peek() <> -1
                 zifu = objStreamReader.ReadLine()
@@ -181,7 +172,7 @@ Partial Public Class Form1
 
             objStreamReader.Close()
 
-            Form2.ListBox1.Text = Trim(TextLine)
+            Form2.ListBox1.Text = ""
             bianji = False
             Form3.Show()
             Call Me.Hide()

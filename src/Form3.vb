@@ -315,15 +315,13 @@ nextstep:
         Form2.ListBox1.Items.Clear()
         '------------面板上添加工程名称------------------------
         Dim reader As New System.IO.StreamReader(mulu & "\工程项目.ly", System.Text.Encoding.GetEncoding("GB2312"))
-        Dim dxdstr2 As String
         Dim str As String
-        dxdstr2 = ""
         While reader.Peek <> -1
             str = reader.ReadLine
             Form2.ListBox1.Items.Add(str)
         End While
         reader.Close()
-        Form2.ListBox1.Text = Trim(dxdstr2)
+        Form2.ListBox1.Text = ""
         Form2.Show()
         Me.Hide()
     End Sub
