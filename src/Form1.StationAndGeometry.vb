@@ -14,7 +14,7 @@ Partial Public Class Form1
     Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
 
 #End Region
-#Region "计算坡度线上横桥向挂距"
+#Region "高程计算模块"
     Sub gcjs()
         If wusqx = False Then
             Dim xia, cha, zhong As Double
@@ -96,7 +96,7 @@ Partial Public Class Form1
         End If
     End Sub
 #End Region
-#Region "后进前出模块"
+#Region "缓和曲线模块"
     Public Sub hhqxmk(ByVal xi, ByVal a)
         Dim ji, shang, xia As Double, j As Integer = 1
         shang = 1#
